@@ -1,0 +1,4 @@
+Partial Class frmH0501QF
+    Inherits System.Windows.Forms.Form
+
+End Class
