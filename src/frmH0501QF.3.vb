@@ -204,10 +204,10 @@ Partial Public Class frmH0501QF
                 If ShipmentDenpNo > 0 Then shipmentDenp = New SyukkaDenp(gobjHttzm.gudtKey.intS_DATE, gobjHttzm.gudtKey.intTENPO, gobjHttzm.gudtKey.intSEQ)
                 ' The update is stored as a delegate and not run yet. If the user answers No at
                 ' the prompt below, nothing has been written.
-                execAction = Sub() service.UpdateOrCreateBy(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo, ValidData, shipmentDenp)
+                execAction = Sub() service.UpdateOrCreateBy(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo, ToUriageDenp(), shipmentDenp)
             Case 処理Mode.変更
                 msgMode = "変更"
-                execAction = Sub() service.UpdateBy(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo, ValidData)
+                execAction = Sub() service.UpdateBy(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo, ToUriageDenp())
             Case 処理Mode.削除
                 msgMode = "削除"
                 execAction = Sub() service.RemoveBy(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo)

@@ -164,6 +164,13 @@ Partial Public Class frmH0501QF
             lbl取引先コード.Text = value.ToString
         End Set
     End Property
+
+    ''' <summary>区分の入った明細行（画面の順）</summary>
+    Public ReadOnly Property ValidData As List(Of DetailInputViewModel)
+        Get
+            Return _InputData.Where(Function(x) x.Kubn <> 0).ToList
+        End Get
+    End Property
 #End Region
 
 #Region "画面項目定義体登録・取得処理"
@@ -614,8 +621,8 @@ Partial Public Class frmH0501QF
         ' The grid is disabled while quantities are written. It is re-enabled before Focus, since
         ' a disabled control cannot take focus.
         DetailInputView.Enabled = False
-        ' Rows with an empty JAN keep their current quantity.
-        For Each v In ValidData.Where(Function(x) x.Jan <> "")
+        ' Rows without a JAN keep their current quantity.
+        For Each v In ValidData.Where(Function(x) x.Jan <> 0)
             v.Kosu = Get出荷数(v.Jan, gobjHttzm.glstData)
         Next
         DetailInputView.Enabled = True

@@ -822,7 +822,7 @@ Partial Public Class frmH0501QF
                     ' In unified mode a linked line is protected only in change mode. In other
                     ' modes any line linked to an order detail cannot be cleared.
                     If gblnIs統一伝票 Then
-                        If (Me.genmMode = 処理Mode.変更) AndAlso vm.RelateJucyuDetail IsNot Nothing Then
+                        If (genmMode = 処理Mode.変更) AndAlso vm.RelateJucyuDetail IsNot Nothing Then
                             ShowFooterMessage("行クリアできない明細です")
                         Else
                             DataReset(vm)

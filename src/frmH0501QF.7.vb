@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports GrapeCity.Win.MultiRow
 Imports clsQFLA
-Imports Frm顧客検索
 
 Partial Public Class frmH0501QF
 
@@ -52,7 +51,7 @@ Partial Public Class frmH0501QF
     ''' Returns the count of the first entry with this JAN, or 0 if there is none.
     ''' </summary>
     Private Function Get出荷数(lngJan As Long, lstData As List(Of clsHTTZM.Data_M)) As Decimal
-        For Each data In lstData
+        For Each data As clsHTTZM.Data_M In lstData
             If data.lngJAN = lngJan Then
                 Return data.decKOSU
             End If
@@ -653,13 +652,11 @@ Partial Public Class frmH0501QF
     Private Function frm顧客検索Show() As Long
         frm顧客検索Show = -1
 
-        Using Frm As New mFrm顧客検索
-            Call Frm.ShowDialog()
-
-            If Frm.blnOutFlag = True Then
+        Using Frm As New frm顧客検索
+            If Frm.ShowDialog() = DialogResult.OK Then
                 'textボックス当該币化のないときは焦点をFORM移す
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-                Return Frm.lngKYAKU
+                Return Frm.SelectedCcd
             End If
         End Using
     End Function

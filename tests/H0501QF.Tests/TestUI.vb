@@ -1,0 +1,119 @@
+Imports System.IO
+Imports System.Reflection
+Imports MySqlConnector
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the real form on the test thread: the sample database is loaded afresh, the settings and
+''' clsCommDB.dll are put where the form looks, keys go through the controls' own key handlers, and
+''' every modal window (message boxes included) is handed to <see cref="OnDialog"/>.
+''' </summary>
+Public Module TestUI
+    Public Messages As New List(Of String)
+    ''' <summary>Called for each modal window that opens; returns True when it has answered it.</summary>
+    Public OnDialog As Func(Of Form, Boolean)
+    Private WithEvents tmrWatch As Timer
+    Private ReadOnly mobjSeen As New HashSet(Of Form)
+    Public ReadOnly Root As String = FindRoot()
+
+    Private Function FindRoot() As String
+        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not File.Exists(Path.Combine(dir.FullName, "db", "schema.sql"))
+            dir = dir.Parent
+        End While
+        Return dir.FullName
+    End Function
+
+    Public Function Connect() As MySqlConnection
+        Dim cnn As New MySqlConnection("Server=127.0.0.1;Port=33061;User ID=h0501qf;Password=h0501qf;Database=h0501qf;CharSet=utf8mb4")
+        cnn.Open()
+        Return cnn
+    End Function
+
+    Public Function Scalar(ByVal sql As String) As Object
+        Using cnn = Connect(), cmd As New MySqlCommand(sql, cnn)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>Reloads schema and sample, and copies the settings beside the running host.</summary>
+    Public Sub ResetAll()
+        Using cnn = Connect()
+            Dim sql = "DROP DATABASE h0501qf; CREATE DATABASE h0501qf CHARACTER SET utf8mb4; USE h0501qf;" &
+                File.ReadAllText(Path.Combine(Root, "db", "schema.sql")) & File.ReadAllText(Path.Combine(Root, "db", "sample.sql"))
+            Using cmd As New MySqlCommand(sql, cnn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim src = AppDomain.CurrentDomain.BaseDirectory
+        Dim dst = Application.StartupPath
+        Directory.CreateDirectory(Path.Combine(dst, "INI"))
+        For Each f In Directory.GetFiles(Path.Combine(src, "INI"))
+            File.Copy(f, Path.Combine(dst, "INI", Path.GetFileName(f)), True)
+        Next
+        If Not String.Equals(Path.GetFullPath(src).TrimEnd("/"c), Path.GetFullPath(dst).TrimEnd("/"c)) Then
+            File.Copy(Path.Combine(src, "clsCommDB.dll"), Path.Combine(dst, "clsCommDB.dll"), True)
+        End If
+        Messages.Clear()
+        OnDialog = Nothing
+        genmMode = 処理Mode.新規
+        gobjCommDB = Nothing
+    End Sub
+
+    ''' <summary>Starts the program's form as the program does and waits until its start is done.</summary>
+    Public Function StartForm() As frmH0501QF
+        ResetAll()
+        If tmrWatch Is Nothing Then
+            tmrWatch = New Timer With {.Interval = 100}
+            tmrWatch.Start()
+        End If
+        Dim frm As New frmH0501QF
+        frm.Show()
+        Pump(1500)
+        Return frm
+    End Function
+
+    Public Sub Pump(Optional ByVal ms As Integer = 200)
+        Dim t = Date.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Date.Now < t
+    End Sub
+
+    ''' <summary>Sends a key through the control's own KeyDown (and KeyPress for characters).</summary>
+    Public Sub Press(ByVal ctl As Control, ByVal key As Keys)
+        Dim e As New KeyEventArgs(key)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, {e})
+        Pump(100)
+    End Sub
+
+    ''' <summary>Types text into a field and presses Enter on it.</summary>
+    Public Sub Enter(ByVal ctl As Control, ByVal text As String)
+        ctl.Focus()
+        ctl.Text = text
+        Press(ctl, Keys.Enter)
+    End Sub
+
+    ''' <summary>Presses function key n as the F-key panel does.</summary>
+    Public Sub Fkey(ByVal frm As frmH0501QF, ByVal n As Integer)
+        frm.CntFP.cntFkey_Down_Chk(n)
+        Pump(300)
+    End Sub
+
+    Private Sub tmrWatch_Tick(sender As Object, e As EventArgs) Handles tmrWatch.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not f.Modal OrElse mobjSeen.Contains(f) Then Continue For
+            If f.GetType.Name = "MessageBoxForm" Then
+                mobjSeen.Add(f)
+                Dim fld = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Messages.Add(CStr(If(fld Is Nothing, f.Text, fld.GetValue(f))))
+                f.DialogResult = DialogResult.OK
+            ElseIf OnDialog IsNot Nothing AndAlso OnDialog(f) Then
+                mobjSeen.Add(f)
+            End If
+        Next
+    End Sub
+End Module
