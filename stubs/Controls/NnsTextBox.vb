@@ -81,7 +81,7 @@ Namespace NnsTextBox
                 ElseIf fncCheck(strText) Then
                     If NnsFormat <> "" Then Text = CDec(strText).ToString(NnsFormat)
                 Else
-                    If NnsMsg <> "" Then MessageBox.Show(NnsMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show(If(NnsMsg = "", "入力の値が正しくありません", NnsMsg), "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     e.Cancel = True
                     SelectAll()
                     Return

@@ -40,6 +40,14 @@ Namespace frmMASTER_GET
         Private txtTo As TextBox
         Private dgvMaster As DataGridView
 
+        ''' <summary>製品バージョン（本 DLL の Version）。Mono の Control.ProductVersion は常に 1.0.0.0 なので自前で読む</summary>
+        Public Shadows ReadOnly Property ProductVersion As String
+            Get
+                Return CType(Attribute.GetCustomAttribute(GetType(mfrmMASTER_GET).Assembly,
+                    GetType(Reflection.AssemblyInformationalVersionAttribute)), Reflection.AssemblyInformationalVersionAttribute).InformationalVersion
+            End Get
+        End Property
+
         Public Class MasterRow
             Public Property CD As Long
             Public Property NM As String

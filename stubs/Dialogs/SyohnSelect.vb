@@ -59,6 +59,7 @@ Namespace frmSYOHN_SELECT
             AddHandler dgvSyohn.CellDoubleClick, Sub(s, e) If e.RowIndex >= 0 Then subCommit()
             Controls.AddRange(New Control() {dgvSyohn, pnlTop, pnlBottom})
             CancelButton = btnClose
+            ActiveControl = txtKey
         End Sub
 
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)

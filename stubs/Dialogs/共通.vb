@@ -17,13 +17,13 @@ Namespace cls共通
             MaximizeBox = False
             MinimizeBox = False
             StartPosition = FormStartPosition.CenterScreen
-            ClientSize = New Size(300, 110)
+            ClientSize = New Size(330, 110)
             KeyPreview = True
             Font = New Font("ＭＳ ゴシック", 11.25!)
-            txtPass = New TextBox With {.Location = New Point(120, 20), .Size = New Size(160, 22), .UseSystemPasswordChar = True,
+            txtPass = New TextBox With {.Location = New Point(120, 20), .Size = New Size(200, 22), .UseSystemPasswordChar = True,
                                         .ImeMode = ImeMode.Disable, .MaxLength = 9}
-            btnOK = New Button With {.Text = "OK", .Location = New Point(110, 65), .Size = New Size(80, 30)}
-            Dim btnCancel As New Button With {.Text = "キャンセル", .Location = New Point(200, 65), .Size = New Size(80, 30),
+            btnOK = New Button With {.Text = "OK", .Location = New Point(110, 65), .Size = New Size(90, 30)}
+            Dim btnCancel As New Button With {.Text = "キャンセル", .Location = New Point(210, 65), .Size = New Size(110, 30),
                                               .DialogResult = DialogResult.Cancel}
             Controls.AddRange(New Control() {New Label With {.Text = "パスワード:", .Location = New Point(10, 23), .AutoSize = True},
                                              txtPass, btnOK, btnCancel})

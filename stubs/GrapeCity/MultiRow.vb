@@ -115,7 +115,11 @@ Namespace GrapeCity.Win.MultiRow
                 If value Is Nothing Then
                     If p.PropertyType.IsValueType Then Return
                 Else
-                    value = Convert.ChangeType(value, p.PropertyType, CultureInfo.CurrentCulture)
+                    Try
+                        value = Convert.ChangeType(value, p.PropertyType, CultureInfo.CurrentCulture)
+                    Catch ex As OverflowException
+                        Return  ' 型に収まらない入力は書き戻さない
+                    End Try
                 End If
                 p.SetValue(item, value, Nothing)
             End Set
@@ -799,7 +803,7 @@ Namespace GrapeCity.Win.MultiRow
                             Return True
                         End If
                     Case Keys.Up, Keys.Down
-                        If mobjCurSection IsNot Nothing Then
+                        If mobjCurSection IsNot Nothing AndAlso mctlEdit IsNot mcboEdit Then
                             Dim r = mobjCurSection.Index + If(keyData = Keys.Up, -1, 1)
                             If r >= 0 AndAlso r < mlstRows.Count Then
                                 MoveTo(New CellPosition(r, If(CanEnter(r, mintCurCell), mintCurCell, FirstCell(r))))

@@ -6,9 +6,9 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Drives the real form on the test thread: the sample database is loaded afresh, the settings and
-''' clsCommDB.dll are put where the form looks, keys go through the controls' own key handlers, and
-''' every modal window (message boxes included) is handed to <see cref="OnDialog"/>.
+''' Drives the real form on the test thread: the sample database is loaded afresh, the command line
+''' points the program at the test folder, keys go through the controls' own key handlers, and every
+''' modal window (message boxes included) is handed to <see cref="OnDialog"/>.
 ''' </summary>
 Public Module TestUI
     Public Messages As New List(Of String)
@@ -26,6 +26,10 @@ Public Module TestUI
         Return dir.FullName
     End Function
 
+    <Runtime.InteropServices.DllImport("__Internal", EntryPoint:="mono_runtime_set_main_args")>
+    Private Function SetMainArgs(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
     Public Function Connect() As MySqlConnection
         Dim cnn As New MySqlConnection("Server=127.0.0.1;Port=33061;User ID=h0501qf;Password=h0501qf;Database=h0501qf;CharSet=utf8mb4")
         cnn.Open()
@@ -38,7 +42,7 @@ Public Module TestUI
         End Using
     End Function
 
-    ''' <summary>Reloads schema and sample, and copies the settings beside the running host.</summary>
+    ''' <summary>Reloads schema and sample.</summary>
     Public Sub ResetAll()
         Using cnn = Connect()
             Dim sql = "DROP DATABASE h0501qf; CREATE DATABASE h0501qf CHARACTER SET utf8mb4; USE h0501qf;" &
@@ -47,15 +51,6 @@ Public Module TestUI
                 cmd.ExecuteNonQuery()
             End Using
         End Using
-        Dim src = AppDomain.CurrentDomain.BaseDirectory
-        Dim dst = Application.StartupPath
-        Directory.CreateDirectory(Path.Combine(dst, "INI"))
-        For Each f In Directory.GetFiles(Path.Combine(src, "INI"))
-            File.Copy(f, Path.Combine(dst, "INI", Path.GetFileName(f)), True)
-        Next
-        If Not String.Equals(Path.GetFullPath(src).TrimEnd("/"c), Path.GetFullPath(dst).TrimEnd("/"c)) Then
-            File.Copy(Path.Combine(src, "clsCommDB.dll"), Path.Combine(dst, "clsCommDB.dll"), True)
-        End If
         Messages.Clear()
         OnDialog = Nothing
         genmMode = 処理Mode.新規
@@ -63,7 +58,9 @@ Public Module TestUI
     End Sub
 
     ''' <summary>Starts the program's form as the program does and waits until its start is done.</summary>
-    Public Function StartForm() As frmH0501QF
+    Public Function StartForm(Optional ByVal arg As String = "") As frmH0501QF
+        ' The program reads its folder (Application.StartupPath) and Command() from the command line.
+        SetMainArgs(2, {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "H0501QF.exe"), arg})
         ResetAll()
         If tmrWatch Is Nothing Then
             tmrWatch = New Timer With {.Interval = 100}
