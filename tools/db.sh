@@ -1,5 +1,5 @@
 #!/bin/bash
-# Private MariaDB for H0501QF (no systemd): 127.0.0.1:33061, data and socket under $DBDIR (default <repo>/.db).
+# Private MariaDB for H0501QF (no systemd): 127.0.0.1:${DBPORT:-33061}, data and socket under $DBDIR (default <repo>/.db).
 # tools/db.sh [start]  start (if not running) and, when the database is missing, create it and load db/*.sql
 # tools/db.sh reload   drop the database and load db/schema.sql and db/sample.sql again
 # tools/db.sh stop     stop the server started here
@@ -36,11 +36,11 @@ start)
     [ -d "$D/data/mysql" ] || mariadb-install-db --no-defaults --user=root --datadir="$D/data" \
       --auth-root-authentication-method=socket --skip-test-db --force >"$D/install.log" 2>&1
     setsid mariadbd --no-defaults --user=root --datadir="$D/data" --socket="$SOCK" --pid-file="$D/run/mysqld.pid" \
-      --port=33061 --bind-address=127.0.0.1 --character-set-server=utf8mb4 >"$D/mariadbd.log" 2>&1 < /dev/null &
+      --port="${DBPORT:-33061}" --bind-address=127.0.0.1 --character-set-server=utf8mb4 >"$D/mariadbd.log" 2>&1 < /dev/null &
     for i in $(seq 60); do up && break; sleep 0.5; done
     up || { echo "mariadbd did not start, see $D/mariadbd.log" >&2; exit 1; }
   fi
   if [ -z "$(sql -N -e "SHOW DATABASES LIKE 'h0501qf'")" ]; then load; else echo "h0501qf already there (tools/db.sh reload to reload)"; fi
-  echo "MariaDB on 127.0.0.1:33061, socket $SOCK" ;;
+  echo "MariaDB on 127.0.0.1:${DBPORT:-33061}, socket $SOCK" ;;
 *) echo "usage: $0 [start|reload|stop]" >&2; exit 2 ;;
 esac

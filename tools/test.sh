@@ -2,7 +2,7 @@
 # Builds and runs the tests: MariaDB with the sample (tools/db.sh) and Xvfb; stops the server if it started it.
 set -euo pipefail
 cd "$(dirname "$0")/.."
-if ! mariadb-admin --no-defaults -h127.0.0.1 -P33061 ping >/dev/null 2>&1; then
+if ! mariadb-admin --no-defaults -h127.0.0.1 -P"${DBPORT:-33061}" ping >/dev/null 2>&1; then
   tools/db.sh start
   trap 'tools/db.sh stop' EXIT
 else

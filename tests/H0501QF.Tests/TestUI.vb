@@ -31,7 +31,9 @@ Public Module TestUI
     End Function
 
     Public Function Connect() As MySqlConnection
-        Dim cnn As New MySqlConnection("Server=127.0.0.1;Port=33061;User ID=h0501qf;Password=h0501qf;Database=h0501qf;CharSet=utf8mb4")
+        ' The connection the program's settings name.
+        Dim ini = XDocument.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "INI", "clsCommDB.xml"))
+        Dim cnn As New MySqlConnection(ini.Root.Element("Xmlオラクル").Value)
         cnn.Open()
         Return cnn
     End Function
