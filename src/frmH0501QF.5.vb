@@ -624,6 +624,7 @@ Partial Public Class frmH0501QF
         ' Rows without a JAN keep their current quantity.
         For Each v In ValidData.Where(Function(x) x.Jan <> 0)
             v.Kosu = Get出荷数(v.Jan, gobjHttzm.glstData)
+            v.Urkei = New Rounding().Round(v.Urkin * v.Kosu, 0, gintRound売価)
         Next
         DetailInputView.Enabled = True
         DetailInputView.Focus()

@@ -115,4 +115,15 @@ Public Module TestUI
             End If
         Next
     End Sub
+
+    ''' <summary>Types text into a grid cell of the line and presses Enter (the grid's shortcut key moves on).</summary>
+    Public Sub EditCell(ByVal frm As frmH0501QF, ByVal row As Integer, ByVal cell As String, ByVal text As String)
+        Dim grid = frm.DetailInputView
+        grid.Focus()
+        grid.CurrentCellPosition = New GrapeCity.Win.MultiRow.CellPosition(row, grid.Rows(row).Cells.First(Function(c) c.Name = cell).CellIndex)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        GetType(Control).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid.EditingControl, {New Message, Keys.Enter})
+        Pump(100)
+    End Sub
 End Module
