@@ -103,6 +103,10 @@ Module modMaster
                 .MaximizeBox = False
                 .ShowInTaskbar = False
                 .KeyPreview = True
+                ' Mono draws no days in the default 8.25pt font; the form grows to the calendar's size
+                .Font = New Font("ＭＳ ゴシック", 11.25!)
+                .AutoSize = True
+                .AutoSizeMode = AutoSizeMode.GrowAndShrink
             End With
             cal.MaxSelectionCount = 1
 
@@ -127,7 +131,6 @@ Module modMaster
                                     End Sub
 
             frm.Controls.Add(cal)
-            frm.ClientSize = cal.Size
             frm.ShowDialog(ctlTarget.FindForm())
         End Using
 

@@ -103,6 +103,8 @@ Public Module TestUI
     End Sub
 
     Private Sub tmrWatch_Tick(sender As Object, e As EventArgs) Handles tmrWatch.Tick
+        ' Shared dialogs (master search, staff password) are shown again: forget the closed ones.
+        mobjSeen.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not f.Modal OrElse mobjSeen.Contains(f) Then Continue For
             If f.GetType.Name = "MessageBoxForm" Then
@@ -114,5 +116,26 @@ Public Module TestUI
                 mobjSeen.Add(f)
             End If
         Next
+    End Sub
+
+    ''' <summary>Every control of type T inside ctl.</summary>
+    Public Function Find(Of T As Control)(ByVal ctl As Control) As List(Of T)
+        Dim lst As New List(Of T)
+        For Each c As Control In ctl.Controls
+            If TypeOf c Is T Then lst.Add(CType(c, T))
+            lst.AddRange(Find(Of T)(c))
+        Next
+        Return lst
+    End Function
+
+    ''' <summary>The button of a dialog with this text.</summary>
+    Public Function FindButton(ByVal f As Form, ByVal text As String) As Button
+        Return Find(Of Button)(f).First(Function(b) b.Text = text)
+    End Function
+
+    ''' <summary>Puts the cursor on the grid row whose column col holds value.</summary>
+    Public Sub SelectRow(ByVal dgv As DataGridView, ByVal col As String, ByVal value As Object)
+        Dim row = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.DataBoundItem.GetType.GetProperty(col).GetValue(r.DataBoundItem)) = CStr(value))
+        dgv.CurrentCell = row.Cells(0)
     End Sub
 End Module
