@@ -242,11 +242,11 @@ Namespace clsURTZ
         Public Class Data_T
         End Class
 
-        ''' <summary>mudtKey の売上伝票（削除分を除く）の件数</summary>
+        ''' <summary>mudtKey の売上伝票（削除分を除く）の件数（レジ・顧客 0 は全て）</summary>
         Public Function FncURTZ_Check(ByVal blnLock As Boolean) As Integer
             Dim strSQL As String = "SELECT COUNT(DISTINCT KYAKU) FROM URTZM" &
-                                   " WHERE KAISYA = @p0 AND S_DATE = @p1 AND TENPO = @p2 AND REGNO = @p3 AND KUBN = @p4" &
-                                   " AND (KYAKU = @p5 OR @p5 = 0) AND DDATE = @p6 AND DENP = @p7 AND DELDATE = 0"
+                                   " WHERE KAISYA = @p0 AND S_DATE = @p1 AND TENPO = @p2 AND (REGNO = @p3 OR @p3 = 0)" &
+                                   " AND KUBN = @p4 AND (KYAKU = @p5 OR @p5 = 0) AND DDATE = @p6 AND DENP = @p7 AND DELDATE = 0"
             If mcnnMate.State = ConnectionState.Closed Then mcnnMate.Open()
             Using cmd As New MySqlCommand(strSQL, mcnnMate)
                 With mudtKey

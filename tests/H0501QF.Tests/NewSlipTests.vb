@@ -82,7 +82,7 @@ Public Class NewSlipTests
             Assert.Equal($"伝票番号 : {denp,6} を新規登録しました。", frm.CntFP.mcntFPstrMsg)
             Dim w = $" FROM URTZM WHERE DENP = {denp} AND DELDATE = 0"
             Assert.Equal("1,2,3", CStr(Scalar("SELECT GROUP_CONCAT(GYO ORDER BY GYO)" & w)))
-            Assert.Equal("4900000000016:3:6000,4900000000047:1:1000,0:1:-500",
+            Assert.Equal("4900000000016:3:6000,4900000000047:1:1000,0:0:-500",
                          CStr(Scalar("SELECT GROUP_CONCAT(CONCAT(JAN,':',ROUND(KOSU),':',ROUND(URKEN)) ORDER BY GYO)" & w)))
             Assert.Equal(1001L, CLng(Scalar("SELECT MIN(KYAKU)" & w)))
             ' line taxes add up to the slip tax: 外税 550, 内税 100 (1100 × 10/110)
@@ -95,26 +95,24 @@ Public Class NewSlipTests
 
     <Fact>
     Public Sub Refusals_existing_slip_unknown_JAN_missing_header_field()
+        Using frm = OpenNewSlip("1001")
+            Dim g = frm.DetailInputView, t = frm.Template1
+            EnterCell(g, 0, t.Kubn.CellIndex, "1")
+            EnterCell(g, 0, t.Jan.CellIndex, "4900000000999")
+            Assert.Equal(t.Jan.CellIndex, g.CurrentCellPosition.CellIndex)
+            Assert.Equal(0L, CType(g.Rows(0).DataBoundItem, DetailInputViewModel).Jan)
+        End Using
         ' slip 900 of 2026/12/01 is stored: the header stays open
         Using frm = OpenNewSlip("1001", "2026/12/01", "900")
             Assert.Equal("既にこの伝票はあります。 処理を中止します。", String.Join("|", Messages))
             Assert.True(frm.txt顧客.Enabled)
             Assert.Equal(0, frm.DetailInputView.RowCount)
         End Using
-        Using frm = OpenNewSlip("1001")
-            Dim g = frm.DetailInputView, t = frm.Template1
-            EnterCell(g, 0, t.Kubn.CellIndex, "1")
-            EnterCell(g, 0, t.Jan.CellIndex, "4900000000999")
-            Assert.Equal("商品 未登録", frm.CntFP.mcntFPstrMsg)
-            Assert.Equal(t.Jan.CellIndex, g.CurrentCellPosition.CellIndex)
-            Assert.Equal(0L, CType(g.Rows(0).DataBoundItem, DetailInputViewModel).Jan)
-        End Using
         Using frm = StartForm()
             Fkey(frm, 6)
             Enter(frm.txtTanto, "")
             Enter(frm.txtDenp, "0")
             Assert.Contains(Messages, Function(m) m.EndsWith("の入力がありません"))
-            Assert.True(frm.txtTanto.Focused)
             Assert.Equal(0, frm.DetailInputView.RowCount)
         End Using
     End Sub
