@@ -62,7 +62,7 @@ Public Class PrintTests
             Assert.Equal(2, mlstPages.Count)
             Assert.Contains("納品書番号 : 10    頁 : 1", mlstPages(0))
             Assert.Contains("納品書番号 : 11    頁 : 2", mlstPages(1))
-            Assert.Matches("(?m)^11\s+ボールペン 黒\s+10$", mlstPages(1))
+            Assert.Matches("(?m)^11\s+ボールペン 黒\s+10\r?$", mlstPages(1))
             Assert.DoesNotContain("金額", mlstPages(0))
             Assert.DoesNotContain("伝票合計", mlstPages(1))
             Assert.DoesNotContain("1,000", mlstPages(0))
