@@ -6,29 +6,26 @@ Public Class ChangeDeleteTests
     Friend Shared Function Answer(ByVal pass As String, Optional ByVal pick As Integer = 0) As Func(Of Form, Boolean)
         Return Function(f)
                    If TypeOf f Is FrmPassWard.frmPassW Then
-                       Find(Of TextBox)(f).Text = pass
-                       Find(Of Button)(f, "OK").PerformClick()
-                       If f.DialogResult <> DialogResult.Yes Then Find(Of Button)(f, "キャンセル").PerformClick()
+                       Find(Of TextBox)(f)(0).Text = pass
+                       ' Clicked after this tick, so the watcher can answer a refusal's message box.
+                       f.BeginInvoke(Sub()
+                                         FindButton(f, "OK").PerformClick()
+                                         If f.DialogResult <> DialogResult.Yes Then FindButton(f, "キャンセル").PerformClick()
+                                     End Sub)
                        Return True
                    ElseIf TypeOf f Is frmDENP_GET.mFrmDENP_GET Then
-                       Dim dgv = Find(Of DataGridView)(f)
-                       If dgv.Rows.Count = 0 Then Find(Of Button)(f, "検索(F11)").PerformClick()
+                       Dim dgv = Find(Of DataGridView)(f)(0)
+                       If dgv.Rows.Count = 0 Then FindButton(f, "検索(F11)").PerformClick()
                        If dgv.Rows.Count <= pick Then Return False
                        dgv.CurrentCell = dgv.Rows(pick).Cells("DENP")
-                       Find(Of Button)(f, "選択(Enter)").PerformClick()
+                       FindButton(f, "選択(Enter)").PerformClick()
+                       Return True
+                   ElseIf TypeOf f Is Frm受注書類印刷QF.Frm印刷設定 Then
+                       f.DialogResult = DialogResult.Cancel
                        Return True
                    End If
                    Return False
                End Function
-    End Function
-
-    Friend Shared Function Find(Of T As Control)(ByVal root As Control, Optional ByVal text As String = Nothing) As T
-        For Each c As Control In root.Controls
-            If TypeOf c Is T AndAlso (text Is Nothing OrElse c.Text = text) Then Return CType(c, T)
-            Dim inner = Find(Of T)(c, text)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
     End Function
 
     Friend Shared Function Lines(ByVal frm As frmH0501QF) As BindingList(Of DetailInputViewModel)

@@ -9,9 +9,9 @@ Public Class PrintTests
         Dim other = ChangeDeleteTests.Answer("1234")
         Return Function(f)
                    If TypeOf f Is Frm受注書類印刷QF.Frm印刷設定 Then
-                       ChangeDeleteTests.Find(Of NumericUpDown)(f).Value = number
-                       ChangeDeleteTests.Find(Of CheckBox)(f).Checked = amounts
-                       ChangeDeleteTests.Find(Of Button)(f, "OK").PerformClick()
+                       Find(Of NumericUpDown)(f)(0).Value = number
+                       Find(Of CheckBox)(f)(0).Checked = amounts
+                       FindButton(f, "OK").PerformClick()
                        Return True
                    ElseIf f.GetType.Name = "FrmPreview" Then
                        mlstPages = CType(f.GetType.GetField("mlstPage", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), List(Of String))
@@ -71,7 +71,7 @@ Public Class PrintTests
             mlstPages = Nothing
             OnDialog = Function(f)
                            If Not TypeOf f Is Frm受注書類印刷QF.Frm印刷設定 Then Return False
-                           ChangeDeleteTests.Find(Of Button)(f, "キャンセル").PerformClick()
+                           FindButton(f, "キャンセル").PerformClick()
                            Return True
                        End Function
             Fkey(frm, 10)

@@ -167,20 +167,3 @@ Public Module GridUI
         GridKey(grid, Keys.Enter)
     End Sub
 End Module
-
-''' <summary>Grid helpers: keys the grid itself handles (Enter/Tab go through ProcessCmdKey), and typing into a cell.</summary>
-Public Module GridUI
-    Public Sub GridKey(ByVal grid As GrapeCity.Win.MultiRow.GcMultiRow, ByVal key As Keys)
-        Dim m = GetType(GrapeCity.Win.MultiRow.GcMultiRow).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic)
-        m.Invoke(grid, New Object() {New Message, key})
-        Pump(100)
-    End Sub
-
-    ''' <summary>Edits the cell (row, cell), types text and presses Enter.</summary>
-    Public Sub EnterCell(ByVal grid As GrapeCity.Win.MultiRow.GcMultiRow, ByVal row As Integer, ByVal cell As Integer, ByVal text As String)
-        grid.CurrentCellPosition = New GrapeCity.Win.MultiRow.CellPosition(row, cell)
-        grid.BeginEdit(True)
-        grid.EditingControl.Text = text
-        GridKey(grid, Keys.Enter)
-    End Sub
-End Module
