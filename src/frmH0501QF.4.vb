@@ -445,6 +445,8 @@ Partial Public Class frmH0501QF
         m.Tani = s.mintTANI
         m.TaniName = fncGetNM_MyTable(gdtbTani, m.Tani)
         m.stSyohn = t.Value
+        ' 品番から読んだ行も商品行にする
+        m.Kubn = MeisaiKubn.商品
 
         Dim iCnt As Integer
 

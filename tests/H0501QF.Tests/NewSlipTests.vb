@@ -57,38 +57,31 @@ Public Class NewSlipTests
             Assert.Equal(2, choices)
             Assert.Equal(4900000000023L, Line(frm, 2).Jan)
             EnterCell(g, 2, t.Kosu.CellIndex, "1")
-            ' 品番 lines stay 区分 0 (typing 区分 1 resets them), so they are removed again
-            For r = 1 To 2
-                g.CurrentCellPosition = New GrapeCity.Win.MultiRow.CellPosition(1, t.Kubn.CellIndex)
-                g.BeginEdit(True)
-                Press(g.EditingControl, Keys.F8)
-                g.CancelEdit()
-            Next
             ' a 内税 product (C300, price incl. tax) and a discount line (区分 4 → 売価)
-            EnterCell(g, 1, t.Kubn.CellIndex, "1")
-            EnterCell(g, 1, t.Jan.CellIndex, "4900000000047")
-            EnterCell(g, 1, t.Kosu.CellIndex, "1")
-            EnterCell(g, 2, t.Kubn.CellIndex, "4")
+            EnterCell(g, 3, t.Kubn.CellIndex, "1")
+            EnterCell(g, 3, t.Jan.CellIndex, "4900000000047")
+            EnterCell(g, 3, t.Kosu.CellIndex, "1")
+            EnterCell(g, 4, t.Kubn.CellIndex, "4")
             Assert.Equal(t.Urkin.CellIndex, g.CurrentCellPosition.CellIndex)
-            EnterCell(g, 2, t.Urkin.CellIndex, "500")
-            Assert.Equal(-500D, Line(frm, 2).Urkei)
-            ' totals: 6600 = 6000 + 1100 − 500; 外税 10% of 5500 = 550
-            Assert.Equal("6,600", frm.lblTURkei.Text)
-            Assert.Equal("550", frm.lblTtax.Text)
-            Assert.Equal("7,150", frm.lblTotal.Text)
-            Assert.Equal(3, frm.ValidData.Count)
+            EnterCell(g, 4, t.Urkin.CellIndex, "500")
+            Assert.Equal(-500D, Line(frm, 4).Urkei)
+            ' totals: 8800 = 6000 + 200 + 2000 + 1100 − 500; 外税 10% of 7700 = 770
+            Assert.Equal("8,800", frm.lblTURkei.Text)
+            Assert.Equal("770", frm.lblTtax.Text)
+            Assert.Equal("9,570", frm.lblTotal.Text)
+            Assert.Equal(5, frm.ValidData.Count)
 
             Fkey(frm, 12)
             Assert.Equal($"伝票番号 : {denp,6} を新規登録しました。", frm.CntFP.mcntFPstrMsg)
             Dim w = $" FROM URTZM WHERE DENP = {denp} AND DELDATE = 0"
-            Assert.Equal("1,2,3", CStr(Scalar("SELECT GROUP_CONCAT(GYO ORDER BY GYO)" & w)))
-            Assert.Equal("4900000000016:3:6000,4900000000047:1:1000,0:0:-500",
+            Assert.Equal("1,2,3,4,5", CStr(Scalar("SELECT GROUP_CONCAT(GYO ORDER BY GYO)" & w)))
+            Assert.Equal("4900000000016:3:6000,4900000000030:2:200,4900000000023:1:2000,4900000000047:1:1000,0:0:-500",
                          CStr(Scalar("SELECT GROUP_CONCAT(CONCAT(JAN,':',ROUND(KOSU),':',ROUND(URKEN)) ORDER BY GYO)" & w)))
             Assert.Equal(1001L, CLng(Scalar("SELECT MIN(KYAKU)" & w)))
-            ' line taxes add up to the slip tax: 外税 550, 内税 100 (1100 × 10/110)
-            Assert.Equal(550D, CDec(Scalar("SELECT SUM(URKES - URKEN)" & w & " AND TAXKUBN = 0")))
+            ' line taxes add up to the slip tax: 外税 770, 内税 100 (1100 × 10/110)
+            Assert.Equal(770D, CDec(Scalar("SELECT SUM(URKES - URKEN)" & w & " AND TAXKUBN = 0")))
             Assert.Equal(100D, CDec(Scalar("SELECT SUM(URKES - URKEN)" & w & " AND TAXKUBN = 1")))
-            Assert.Equal("ポロシャツ 白 M,手帳 2027年版",
+            Assert.Equal("ポロシャツ 白 M,ボールペン 黒",
                          CStr(Scalar($"SELECT GROUP_CONCAT(SNM ORDER BY GYO) FROM JUTZT WHERE SEQ = {denp} AND GYO <= 2")))
         End Using
     End Sub
