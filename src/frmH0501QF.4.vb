@@ -106,6 +106,7 @@ Partial Public Class frmH0501QF
                 If Not SetJanToModel(model, val) Then
                     DirectCast(DetailInputView.EditingControl, TextBox).SelectAll()
                     e.Cancel = True
+                    Exit Sub
                 Else
                     ' A non-blank Open1 hides the list price cell. The same rule is applied after
                     ' every product load, on ItemAdded and ItemChanged, and is undone by clicking

@@ -92,6 +92,7 @@ Public Class NewSlipTests
             Dim g = frm.DetailInputView, t = frm.Template1
             EnterCell(g, 0, t.Kubn.CellIndex, "1")
             EnterCell(g, 0, t.Jan.CellIndex, "4900000000999")
+            Assert.Equal("商品 未登録", frm.CntFP.mcntFPstrMsg)
             Assert.Equal(t.Jan.CellIndex, g.CurrentCellPosition.CellIndex)
             Assert.Equal(0L, CType(g.Rows(0).DataBoundItem, DetailInputViewModel).Jan)
         End Using
