@@ -27,9 +27,7 @@ Namespace clsQFLA
                                    " WHERE KAISYA = @p0 AND JAN = @p1 AND (TENPO = @p2 OR @p3 = 0)" &
                                    " ORDER BY CASE WHEN TENPO = @p2 THEN 0 ELSE 1 END, TENPO" &
                                    " LIMIT 1"
-            Dim lstData = _commDB.ExecuteQuery(Of clsSYOHN.mclsSYOHN.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), jan, tenpo, _syohnTenpoLock).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsSYOHN.mclsSYOHN.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), jan, tenpo, _syohnTenpoLock)
         End Function
     End Class
 
@@ -43,9 +41,7 @@ Namespace clsQFLA
 
         Public Function Find(ByVal bumon As Integer) As clsBUMON.mclsBUMON.Data?
             Dim strSQL As String = "SELECT CD AS mintCD, NM AS mstrNM, URITAX AS mintURITAX FROM BUMON WHERE KAISYA = @p0 AND CD = @p1"
-            Dim lstData = _commDB.ExecuteQuery(Of clsBUMON.mclsBUMON.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), bumon).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsBUMON.mclsBUMON.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), bumon)
         End Function
     End Class
 
@@ -61,9 +57,7 @@ Namespace clsQFLA
             Dim strSQL As String = "SELECT KAISYA AS mintKAISYA, MAIN AS mintMAIN, SUB AS mlngSUB, NM AS mstrNM," &
                                    " VALUE1 AS mdecVALUE1, VALUE2 AS mdecVALUE2" &
                                    " FROM SNAME WHERE KAISYA = @p0 AND MAIN = @p1 AND SUB = @p2"
-            Dim lstData = _commDB.ExecuteQuery(Of clsSNAME.mclsSNAME.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), main, lngSub).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsSNAME.mclsSNAME.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), main, lngSub)
         End Function
     End Class
 
@@ -82,9 +76,7 @@ Namespace clsQFLA
                                    " UKAINM AS mstrUKAINM, UTENNM AS mstrUTENNM," &
                                    " BKKUBN AS mintBKKUBN, KFLG AS mintKFLG, ULASTDATE AS mintULASTDATE" &
                                    " FROM KMF WHERE KAISYA = @p0 AND CCD = @p1"
-            Dim lstData = _commDB.ExecuteQuery(Of clsKMF.mclsKMF.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), ccd).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsKMF.mclsKMF.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), ccd)
         End Function
     End Class
 
@@ -98,9 +90,7 @@ Namespace clsQFLA
 
         Public Function Find(ByVal kaisya As Integer) As clsSYSTM.mclsSYSTM.Data?
             Dim strSQL As String = "SELECT HASU AS mintHASU, NM AS mstrNM FROM SYSTM WHERE KAISYA = @p0"
-            Dim lstData = _commDB.ExecuteQuery(Of clsSYSTM.mclsSYSTM.Data)(strSQL, kaisya).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsSYSTM.mclsSYSTM.Data)(strSQL, kaisya)
         End Function
     End Class
 
@@ -115,9 +105,7 @@ Namespace clsQFLA
         Public Function Find(ByVal jan As Long, ByVal baikaKubn As Integer) As clsSYRITU.mclsSYRITU.Data?
             Dim strSQL As String = "SELECT RITU AS mdecRITU, UKIN AS mdecUKIN, UKINS AS mdecUKINS" &
                                    " FROM SYRITU WHERE KAISYA = @p0 AND JAN = @p1 AND BAIKAKUBN = @p2"
-            Dim lstData = _commDB.ExecuteQuery(Of clsSYRITU.mclsSYRITU.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), jan, baikaKubn).ToList()
-            If lstData.Count = 0 Then Return Nothing
-            Return lstData(0)
+            Return _commDB.fncFindFirst(Of clsSYRITU.mclsSYRITU.Data)(strSQL, CInt(_commDB.Xml初期設定.Xml会社), jan, baikaKubn)
         End Function
     End Class
 

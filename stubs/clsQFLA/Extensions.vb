@@ -56,6 +56,15 @@ Namespace clsQFLA.Extensions
             Return lstResult
         End Function
 
+        ''' <summary>先頭の1行（なければ Nothing）</summary>
+        <Runtime.CompilerServices.Extension>
+        Friend Function fncFindFirst(Of T As Structure)(ByVal commDB As mclsCommDB, ByVal sql As String, ByVal ParamArray args() As Object) As T?
+            For Each item As T In commDB.ExecuteQuery(Of T)(sql, args)
+                Return item
+            Next
+            Return Nothing
+        End Function
+
         Private Function fncFindMember(ByVal typ As Type, ByVal strName As String) As Reflection.MemberInfo
             Dim flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase
             Dim prop = typ.GetProperty(strName, flags)
