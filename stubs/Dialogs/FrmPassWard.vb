@@ -4,51 +4,15 @@ Imports clsCommDB
 
 Namespace FrmPassWard
 
+    ''' <summary>cls共通.mFrmPassWord と同じ入力欄。OK で共通設定と照合する</summary>
     Public Class frmPassW
-        Inherits Form
-
-        Private WithEvents txtPass As TextBox
-        Private WithEvents btnOK As Button
-        Private WithEvents btnCancel As Button
+        Inherits cls共通.mFrmPassWord
 
         Public Sub New()
-            Text = "パスワード入力"
-            FormBorderStyle = FormBorderStyle.FixedDialog
-            MaximizeBox = False
-            MinimizeBox = False
-            StartPosition = FormStartPosition.CenterScreen
-            ClientSize = New Size(330, 110)
-            KeyPreview = True
-            Font = New Font("ＭＳ ゴシック", 11.25!)
-            txtPass = New TextBox With {.Location = New Point(120, 20), .Size = New Size(200, 22), .UseSystemPasswordChar = True,
-                                        .ImeMode = ImeMode.Disable, .MaxLength = 9}
-            btnOK = New Button With {.Text = "OK", .Location = New Point(110, 65), .Size = New Size(90, 30)}
-            btnCancel = New Button With {.Text = "キャンセル", .Location = New Point(210, 65), .Size = New Size(110, 30),
-                                         .DialogResult = DialogResult.No}
-            Controls.AddRange(New Control() {New Label With {.Text = "パスワード:", .Location = New Point(10, 23), .AutoSize = True},
-                                             txtPass, btnOK, btnCancel})
-            AcceptButton = btnOK
-            CancelButton = btnCancel
+            MyBase.New("パスワード入力", DialogResult.No)
         End Sub
 
-        Protected Overrides Sub OnShown(ByVal e As EventArgs)
-            MyBase.OnShown(e)
-            txtPass.Focus()
-        End Sub
-
-        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-            If e.KeyCode = Keys.F1 Then
-                DialogResult = DialogResult.No
-                Return
-            End If
-            MyBase.OnKeyDown(e)
-        End Sub
-
-        Private Sub txtPass_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPass.KeyPress
-            If Not Char.IsControl(e.KeyChar) AndAlso Not Char.IsDigit(e.KeyChar) Then e.Handled = True
-        End Sub
-
-        Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        Protected Overrides Sub subOK()
             If fncPassCheck(txtPass.Text) Then
                 DialogResult = DialogResult.Yes
             Else

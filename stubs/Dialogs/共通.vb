@@ -8,11 +8,18 @@ Namespace cls共通
         ''' <summary>入力されたパスワード（キャンセル・未入力は 0）</summary>
         Public mintPassWord As Integer
 
-        Private WithEvents txtPass As TextBox
+        Protected WithEvents txtPass As TextBox
         Private WithEvents btnOK As Button
+        Private ReadOnly menmCancel As DialogResult
 
         Public Sub New()
-            Text = "担当者パスワード入力"
+            Me.New("担当者パスワード入力", DialogResult.Cancel)
+        End Sub
+
+        ''' <param name="enmCancel">キャンセル・F1 の結果</param>
+        Protected Sub New(ByVal strTitle As String, ByVal enmCancel As DialogResult)
+            Text = strTitle
+            menmCancel = enmCancel
             FormBorderStyle = FormBorderStyle.FixedDialog
             MaximizeBox = False
             MinimizeBox = False
@@ -24,7 +31,7 @@ Namespace cls共通
                                         .ImeMode = ImeMode.Disable, .MaxLength = 9}
             btnOK = New Button With {.Text = "OK", .Location = New Point(110, 65), .Size = New Size(90, 30)}
             Dim btnCancel As New Button With {.Text = "キャンセル", .Location = New Point(210, 65), .Size = New Size(110, 30),
-                                              .DialogResult = DialogResult.Cancel}
+                                              .DialogResult = enmCancel}
             Controls.AddRange(New Control() {New Label With {.Text = "パスワード:", .Location = New Point(10, 23), .AutoSize = True},
                                              txtPass, btnOK, btnCancel})
             AcceptButton = btnOK
@@ -43,7 +50,7 @@ Namespace cls共通
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             If e.KeyCode = Keys.F1 Then
-                DialogResult = DialogResult.Cancel
+                DialogResult = menmCancel
                 Return
             End If
             MyBase.OnKeyDown(e)
@@ -54,6 +61,10 @@ Namespace cls共通
         End Sub
 
         Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+            subOK()
+        End Sub
+
+        Protected Overridable Sub subOK()
             Integer.TryParse(txtPass.Text, mintPassWord)
             DialogResult = DialogResult.OK
         End Sub
