@@ -15,8 +15,8 @@ Namespace cntHaedPanel
             For i As Integer = 0 To 10
                 mlblName(i) = New Label With {.AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft,
                     .Font = New Font("ＭＳ ゴシック", 11.25!), .BackColor = Color.Transparent}
-                Controls.Add(mlblName(i))
             Next
+            Controls.AddRange(mlblName)
             With mlblName(0)
                 .Font = New Font("ＭＳ ゴシック", 18.0!, FontStyle.Bold)
                 .TextAlign = ContentAlignment.MiddleCenter
@@ -48,8 +48,9 @@ Namespace cntHaedPanel
             Refresh()
         End Sub
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
+        ' フォームの自動スケール後にも配置し直すため OnLayout で行う
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
             Dim w As Integer = ClientSize.Width
             mlblName(1).SetBounds(6, 4, 150, 22)           ' PGMID
             mlblName(2).SetBounds(6, 28, 150, 22)          ' バージョン
