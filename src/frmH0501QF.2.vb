@@ -87,7 +87,7 @@ Partial Public Class frmH0501QF
         '　　　　　 True (※サーバー側で動作)のとき、ASP。
         'T-1151対応
         Dim info As FileVersionInfo = FileVersionInfo.GetVersionInfo(gstrAPL_PATH & "\" & "clsCommDB.dll")
-        If Val(info.ProductVersion.Replace(".", "")) >= 2050 Then
+        If New Version(info.ProductVersion) >= New Version(2, 0, 50, 0) Then
             If gobjCommDB.gintSYS_TYPE = 1 Then
                 mblnModeASP = True
             End If
@@ -495,7 +495,7 @@ Partial Public Class frmH0501QF
                     gobjHttzm.GetJanKosu_ByKey(gobjHttzm.gudtKey, 2)
                     DispMrsKOSU()
                 End If
-                frmShukka = Nothing
+                frmShukka.Dispose()
 
             Case 6  'Ｆ６：新規
                 'Mode設定
@@ -554,6 +554,7 @@ Partial Public Class frmH0501QF
                     subSetFocus_KeyControl()
 
                 End If
+                If frmPassW IsNot Nothing Then frmPassW.Dispose()
 
             Case 8  'Ｆ8：削除
 
@@ -589,6 +590,7 @@ Partial Public Class frmH0501QF
                     '処理区分に応じたフォーカス移動
                     subSetFocus_KeyControl()
                 End If
+                If frmPassW IsNot Nothing Then frmPassW.Dispose()
 
             Case 10 '印刷
                 PreviewReport()
@@ -681,6 +683,7 @@ Partial Public Class frmH0501QF
                 ' Passes the JAN that caused the call; 0 means none.
                 fm.glngInJan = mlngLostJan
                 fm.ShowDialog()
+                fm.Dispose()
 
                 'FPCのTEXTに対しする操作
                 CntFP.mcntFPstrMsg = ""

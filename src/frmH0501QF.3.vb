@@ -306,16 +306,17 @@ Partial Public Class frmH0501QF
             Dim print As New RptPrint(report)
             print.Preview(CInt(gobjCommDB.Xml初期設定.Xml画面解像度))
         Else
-            Dim dialog As New Frm印刷設定()
-            If (dialog.ShowDialog(Me) <> Windows.Forms.DialogResult.OK) Then Return
+            Using dialog As New Frm印刷設定()
+                If (dialog.ShowDialog(Me) <> Windows.Forms.DialogResult.OK) Then Return
 
-            Dim service As New UriageService(gobjCommDB)
-            Dim denp As UriageDenp = service.GetData(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo)
-            Dim reports = CreateReports(denp, dialog.DeliverySlipNumber, dialog.AmountVisible).ToList()
-            If (reports.Count = 0) Then Return
+                Dim service As New UriageService(gobjCommDB)
+                Dim denp As UriageDenp = service.GetData(SDate, Tenpo, RegNo, Kubn, Kyaku, Kyaku, DDate, DenpNo)
+                Dim reports = CreateReports(denp, dialog.DeliverySlipNumber, dialog.AmountVisible).ToList()
+                If (reports.Count = 0) Then Return
 
-            Dim print = New RptPrint(reports)
-            print.Preview(CInt(gobjCommDB.Xml初期設定.Xml画面解像度))
+                Dim print = New RptPrint(reports)
+                print.Preview(CInt(gobjCommDB.Xml初期設定.Xml画面解像度))
+            End Using
         End If
     End Sub
 

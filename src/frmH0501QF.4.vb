@@ -181,12 +181,15 @@ Partial Public Class frmH0501QF
                     ' SetJanToModel does not set Jan itself. Setting it here makes a later barcode
                     ' edit see the loaded product as unchanged.
                     model.Jan = hinbans(0).lngJAN
+                    ' Writes the loaded item number into the editor, as for a choice among several.
+                    DetailInputView.EditingControl.Text = model.Hinban
 
                     Dim teikaIsOpen = String.IsNullOrWhiteSpace(model.Open1)
                     DetailInputView.Rows(e.RowIndex).Cells(Template1.Teika.CellIndex).Visible = teikaIsOpen
 
                 Else
                     ' 複数
+                    If model.Hinban = val Then Exit Sub
                     If IsClicked終了or中止() Then Exit Sub
 
                     Using hinbanSelectForm = New frm品番選択(hinbans)

@@ -314,8 +314,8 @@ Partial Public Class frmH0501QF
             .mcntFPintF_FUNC(10) = False
             .mcntFPstrL_NAME(10) = "F10"
             .mcntFPstrB_NAME(10) = "印刷"
-            .mcntFPcolBColor(10) = gcolF印字
-            .mcntFPcolFColor(10) = gcolB印字
+            .mcntFPcolBColor(10) = gcolB印字
+            .mcntFPcolFColor(10) = gcolF印字
 
             .mcntFPintF_FUNC(11) = False
             .mcntFPstrL_NAME(11) = "F11"
@@ -383,10 +383,11 @@ Partial Public Class frmH0501QF
         strXmlFile = gstrAPL_PATH & C_FILE_MyXML
 
         ser = New XmlSerializer(GetType(XmlData))
-        sr = New System.IO.StreamReader(strXmlFile, System.Text.Encoding.Default)
         ' Item data must be filled before the screen attributes are set, because sub画面項目セット処理
-        ' reads gudt項目Data. Any failure in either step ends the program after the message.
+        ' reads gudt項目Data. Any failure in opening the file or in either step ends the program
+        ' after the message.
         Try
+            sr = New System.IO.StreamReader(strXmlFile, System.Text.Encoding.Default)
             mXml画面定義 = CType(ser.Deserialize(sr), XmlData)
             sr.Close()
             'Xml定義の項目を各項目にセット
@@ -394,7 +395,7 @@ Partial Public Class frmH0501QF
             '---Xml定義の項目を各画面項目属性にセット
             Call sub画面項目セット処理()
         Catch ex As Exception
-            sr.Close()
+            If sr IsNot Nothing Then sr.Close()
             Dim msg = "運用設定情報の取得エラー" & vbCrLf &
                       "プログラムを終了します"
             MessageBox.Show(msg,

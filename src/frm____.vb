@@ -111,13 +111,21 @@ Public Class frm顧客検索
     End Sub
 
     Private Async Function Search() As Task
+        ' The text boxes are read here on the UI thread, not inside the task.
+        Dim strUKAICD As String = Me.TxtUKAICD.Text
+        Dim strUTENCD As String = Me.TxtUTENCD.Text
         Await Task.Run(
             Function() As List(Of KyakuViewModel)
-                Return SearchFor(Me.TxtUKAICD.Text, Me.TxtUTENCD.Text).ToList
+                Return SearchFor(strUKAICD, strUTENCD).ToList
             End Function).ContinueWith(
             Sub(task As Task(Of List(Of KyakuViewModel)))
                 ' Runs on the UI thread because of FromCurrentSynchronizationContext, so the grid
-                ' is touched only there. If the query failed, task.Result rethrows here.
+                ' is touched only there. A failed query is shown; a closed form is left alone.
+                If Me.IsDisposed Then Exit Sub
+                If task.IsFaulted Then
+                    MessageBox.Show(task.Exception.InnerException.Message, strMSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Exit Sub
+                End If
                 dgvHTTZM.DataSource = task.Result
             End Sub, TaskScheduler.FromCurrentSynchronizationContext)
     End Function

@@ -33,17 +33,20 @@ Public Class NewSlipTests
             Assert.Equal(50D, Line(frm, 0).Kakeritu)
             EnterCell(g, 0, t.Kosu.CellIndex, "3")
             Assert.Equal(6000D, Line(frm, 0).Urkei)
-            ' by 品番 (区分 left 0, JAN empty → 品番): one match loads it
+            ' by 品番 (区分 left 0, JAN empty → 品番): one match loads it, and the cell shows its 品番
             EnterCell(g, 1, t.Kubn.CellIndex, "0")
             EnterCell(g, 1, t.Jan.CellIndex, "")
             Assert.Equal(t.Hinban.CellIndex, g.CurrentCellPosition.CellIndex)
-            EnterCell(g, 1, t.Hinban.CellIndex, "B200")
+            EnterCell(g, 1, t.Hinban.CellIndex, "B2")
             Assert.Equal(4900000000030L, Line(frm, 1).Jan)
+            Assert.Equal("B200", Line(frm, 1).Hinban)
             EnterCell(g, 1, t.Kosu.CellIndex, "2")
-            ' several matches open frm品番選択; the second (A100-02) is picked
-            Dim choices = -1
+            ' several matches open frm品番選択; the second (JAN …023, 品番 A100 here) is picked
+            Scalar("UPDATE SYOHN SET HINBAN = 'A100' WHERE JAN = 4900000000023")
+            Dim choices = -1, opened = 0
             OnDialog = Function(f)
                            If TypeOf f IsNot frm品番選択 Then f.DialogResult = DialogResult.Cancel : Return True
+                           opened += 1
                            Dim fld = Function(n As String) f.GetType.GetField(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
                            Dim dgv = CType(fld("dgvHinban"), DataGridView)
                            choices = dgv.RowCount
@@ -57,6 +60,10 @@ Public Class NewSlipTests
             Assert.Equal(2, choices)
             Assert.Equal(4900000000023L, Line(frm, 2).Jan)
             EnterCell(g, 2, t.Kosu.CellIndex, "1")
+            ' leaving that 品番 unchanged opens no second choice and keeps the quantity
+            EnterCell(g, 2, t.Hinban.CellIndex, "A100")
+            Assert.Equal(1, opened)
+            Assert.Equal(1D, Line(frm, 2).Kosu)
             ' a 内税 product (C300, price incl. tax) and a discount line (区分 4 → 売価)
             EnterCell(g, 3, t.Kubn.CellIndex, "1")
             EnterCell(g, 3, t.Jan.CellIndex, "4900000000047")
