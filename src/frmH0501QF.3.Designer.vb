@@ -1,4 +1,0 @@
-Partial Class frmH0501QF
-    Inherits System.Windows.Forms.Form
-
-End Class
