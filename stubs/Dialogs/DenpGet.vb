@@ -137,8 +137,7 @@ Namespace frmDENP_GET
         End Sub
 
         Private Sub subAddCol(ByVal strName As String, ByVal strHeader As String, ByVal intWidth As Integer)
-            Dim col As New DataGridViewTextBoxColumn With {.Name = strName, .DataPropertyName = strName, .HeaderText = strHeader, .Width = intWidth}
-            dgvDENP.Columns.Add(col)
+            dgvDENP.Columns.Add(New DataGridViewTextBoxColumn With {.Name = strName, .DataPropertyName = strName, .HeaderText = strHeader, .Width = intWidth})
         End Sub
 
         ''' <summary>表示のたびに出力を消し、条件を入力値から作り直す</summary>

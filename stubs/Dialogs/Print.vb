@@ -187,8 +187,7 @@ Namespace Frm受注書類印刷QF
         Public Sub New(ByVal denp As UriageDenp, ByVal commDB As mclsCommDB)
             If denp Is Nothing OrElse denp.Details Is Nothing Then Exit Sub
 
-            Dim kmf As clsKMF.mclsKMF.Data? = New KmfDao(commDB).FindByCd(denp.Kyaku)
-            Dim udtKmf As clsKMF.mclsKMF.Data = kmf.GetValueOrDefault()
+            Dim udtKmf As clsKMF.mclsKMF.Data = New KmfDao(commDB).FindByCd(denp.Kyaku).GetValueOrDefault()
 
             Dim intGyo As Integer = 0
             For Each d As UriageDetail In denp.Details

@@ -242,7 +242,7 @@ Namespace clsURTZ
         Public Class Data_T
         End Class
 
-        ''' <summary>mudtKey の売上伝票（削除分を除く）の件数（レジ・顧客 0 は全て）</summary>
+        ''' <summary>mudtKey の売上伝票（削除分を除く）の顧客（KYAKU）の数（レジ・顧客 0 は全て）</summary>
         Public Function FncURTZ_Check(ByVal blnLock As Boolean) As Integer
             Dim strSQL As String = "SELECT COUNT(DISTINCT KYAKU) FROM URTZM" &
                                    " WHERE KAISYA = @p0 AND S_DATE = @p1 AND TENPO = @p2 AND (REGNO = @p3 OR @p3 = 0)" &

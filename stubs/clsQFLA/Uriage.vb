@@ -154,10 +154,10 @@ Namespace clsQFLA
         End Function
 
         ''' <summary>伝票の鍵の条件（@p0..@p8、顧客・得意先 0 は問わない、削除済みは除く）</summary>
-        Private Shared Function KeyWhere(ByVal a As String) As String
+        Private Shared Function KeyWhere(ByVal prefix As String) As String
             Return String.Format(" {0}KAISYA = @p0 AND {0}S_DATE = @p1 AND {0}TENPO = @p2 AND {0}REGNO = @p3 AND {0}KUBN = @p4" &
                                  " AND (@p5 = 0 OR {0}KYAKU = @p5) AND (@p6 = 0 OR {0}CCD = @p6) AND {0}DDATE = @p7" &
-                                 " AND {0}DENP = @p8 AND {0}DELDATE = 0", a)
+                                 " AND {0}DENP = @p8 AND {0}DELDATE = 0", prefix)
         End Function
 
         Private Function Key(ByVal sDate As Integer, ByVal tenpo As Integer, ByVal regNo As Integer, ByVal kubn As Integer,
@@ -260,8 +260,7 @@ Namespace clsQFLA
                     Exec(tx, "UPDATE JYTZM SET DEKOSU = @p0 WHERE KAISYA = @p1 AND S_DATE = @p2 AND TENPO = @p3 AND SEQ = @p4 AND GYO = @p5",
                          d.decJytzDekosu, _kaisya, d.intJytzSDate, slip.Tenpo, d.intJytzSeqNo, d.intJytzGyo)
                 Next
-                For Each o In olds
-                    Dim row = o
+                For Each row In olds
                     If Not slip.Details.Any(Function(d) d.mstrLoadId = row.mstrLoadId AndAlso d.intJytzSDate = row.JYTZ_SDATE AndAlso
                                                 d.intJytzSeqNo = row.JYTZ_SEQNO AndAlso d.intJytzGyo = row.JYTZ_GYO) Then TakeBack(tx, row)
                 Next
