@@ -21,7 +21,7 @@ Partial Class frm顧客検索
     Private Sub InitializeComponent()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
-        Me.dgvHTTZM = New System.Windows.Forms.DataGridView()
+        Me.dgv顧客 = New System.Windows.Forms.DataGridView()
         Me.lblMessage = New System.Windows.Forms.Label()
         Me.btnExit = New System.Windows.Forms.Button()
         Me.lbl01 = New System.Windows.Forms.Label()
@@ -37,16 +37,16 @@ Partial Class frm顧客検索
         Me.UTENCD = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.NM = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.SEL = New System.Windows.Forms.DataGridViewButtonColumn()
-        CType(Me.dgvHTTZM, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dgv顧客, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'dgvHTTZM
+        'dgv顧客
         '
-        Me.dgvHTTZM.AllowUserToAddRows = False
-        Me.dgvHTTZM.AllowUserToDeleteRows = False
-        Me.dgvHTTZM.AllowUserToResizeColumns = False
-        Me.dgvHTTZM.AllowUserToResizeRows = False
+        Me.dgv顧客.AllowUserToAddRows = False
+        Me.dgv顧客.AllowUserToDeleteRows = False
+        Me.dgv顧客.AllowUserToResizeColumns = False
+        Me.dgv顧客.AllowUserToResizeRows = False
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle3.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer))
         DataGridViewCellStyle3.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
@@ -54,13 +54,13 @@ Partial Class frm顧客検索
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.dgvHTTZM.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
-        Me.dgvHTTZM.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvHTTZM.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.UKAICD, Me.UTENCD, Me.NM, Me.SEL})
-        Me.dgvHTTZM.Location = New System.Drawing.Point(4, 92)
-        Me.dgvHTTZM.MultiSelect = False
-        Me.dgvHTTZM.Name = "dgvHTTZM"
-        Me.dgvHTTZM.ReadOnly = True
+        Me.dgv顧客.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle3
+        Me.dgv顧客.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgv顧客.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.UKAICD, Me.UTENCD, Me.NM, Me.SEL})
+        Me.dgv顧客.Location = New System.Drawing.Point(4, 92)
+        Me.dgv顧客.MultiSelect = False
+        Me.dgv顧客.Name = "dgv顧客"
+        Me.dgv顧客.ReadOnly = True
         DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle4.BackColor = System.Drawing.SystemColors.Control
         DataGridViewCellStyle4.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
@@ -68,13 +68,13 @@ Partial Class frm顧客検索
         DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
-        Me.dgvHTTZM.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
-        Me.dgvHTTZM.RowHeadersVisible = False
-        Me.dgvHTTZM.RowTemplate.Height = 21
-        Me.dgvHTTZM.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.dgvHTTZM.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.dgvHTTZM.Size = New System.Drawing.Size(500, 372)
-        Me.dgvHTTZM.TabIndex = 10
+        Me.dgv顧客.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
+        Me.dgv顧客.RowHeadersVisible = False
+        Me.dgv顧客.RowTemplate.Height = 21
+        Me.dgv顧客.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.dgv顧客.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgv顧客.Size = New System.Drawing.Size(500, 372)
+        Me.dgv顧客.TabIndex = 10
         '
         'lblMessage
         '
@@ -297,12 +297,12 @@ Partial Class frm顧客検索
         Me.Controls.Add(Me.btnExit)
         Me.Controls.Add(Me.lbl01)
         Me.Controls.Add(Me.lblMessage)
-        Me.Controls.Add(Me.dgvHTTZM)
+        Me.Controls.Add(Me.dgv顧客)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Location = New System.Drawing.Point(174, 156)
         Me.Name = "frm顧客検索"
         Me.Text = " "
-        CType(Me.dgvHTTZM, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgv顧客, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         Me.Panel1.PerformLayout()
         Me.ResumeLayout(False)
@@ -315,7 +315,7 @@ Partial Class frm顧客検索
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents dgvHTTZM As System.Windows.Forms.DataGridView
+    Friend WithEvents dgv顧客 As System.Windows.Forms.DataGridView
     Private WithEvents TxtUTENCD As NnsTextBox.NnsTextBox
     Friend WithEvents lblUTENCD As System.Windows.Forms.Label
     Private WithEvents TxtUKAICD As NnsTextBox.NnsTextBox

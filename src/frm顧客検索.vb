@@ -36,7 +36,7 @@ Public Class frm顧客検索
 
         End With
 
-        With Me.dgvHTTZM
+        With Me.dgv顧客
             ' Only designer columns show; their DataPropertyName must match KyakuViewModel
             ' property names.
             .AutoGenerateColumns = False
@@ -62,8 +62,8 @@ Public Class frm顧客検索
                 Dim nowait = Search()
             Case Keys.Enter
                 ' Enter outside the grid acts like Tab. Inside the grid it reaches
-                ' dgvHTTZM_KeyDown, which commits.
-                If (Not Me.ActiveControl Is dgvHTTZM) Then
+                ' dgv顧客_KeyDown, which commits.
+                If (Not Me.ActiveControl Is dgv顧客) Then
 
                     e.Handled = True
                     If e.KeyCode = Keys.Up Then
@@ -80,13 +80,13 @@ Public Class frm顧客検索
         Me.Close()
     End Sub
 
-    Private Sub dgvHTTZM_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvHTTZM.CellContentClick
+    Private Sub dgv顧客_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv顧客.CellContentClick
         If e.ColumnIndex = SEL.Index Then
             Commit()
         End If
     End Sub
 
-    Private Sub dgvHTTZM_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles dgvHTTZM.KeyDown
+    Private Sub dgv顧客_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles dgv顧客.KeyDown
         If e.KeyCode = Keys.Return Then
             Commit()
         End If
@@ -96,13 +96,13 @@ Public Class frm顧客検索
         Dim nowait = Search()
     End Sub
 
-    Private Sub dgvHTTZM_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvHTTZM.CellDoubleClick
+    Private Sub dgv顧客_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgv顧客.CellDoubleClick
         Commit()
     End Sub
 
     Private Sub Commit()
-        If dgvHTTZM.CurrentRow Is Nothing Then Exit Sub
-        Dim data = TryCast(dgvHTTZM.CurrentRow.DataBoundItem, KyakuViewModel)
+        If dgv顧客.CurrentRow Is Nothing Then Exit Sub
+        Dim data = TryCast(dgv顧客.CurrentRow.DataBoundItem, KyakuViewModel)
         If data Is Nothing Then Exit Sub
         _selectedCcd = data.CCD
         ' OK tells the caller SelectedCcd is set. Closing by F1 or 戻る leaves it at 0.
@@ -126,7 +126,7 @@ Public Class frm顧客検索
                     MessageBox.Show(task.Exception.InnerException.Message, strMSG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
-                dgvHTTZM.DataSource = task.Result
+                dgv顧客.DataSource = task.Result
             End Sub, TaskScheduler.FromCurrentSynchronizationContext)
     End Function
 

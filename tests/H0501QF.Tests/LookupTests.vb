@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Jobs 9–13 and 15 (F3): history, customer search, master search, staff change, calendar, product master, clear.</summary>
+''' <summary>History, customer search, master search, staff change, calendar, product master and F3 clear.</summary>
 Public Class LookupTests
 
     ''' <summary>Answers the master search (stores / staff) by picking the row with this code.</summary>
@@ -18,12 +18,12 @@ Public Class LookupTests
         Return Function(f)
                    Dim frm = TryCast(f, frm顧客検索)
                    If frm Is Nothing Then Return False
-                   If frm.dgvHTTZM.RowCount = 0 Then
+                   If frm.dgv顧客.RowCount = 0 Then
                        frm.btn検索.PerformClick()      ' the search is asynchronous: pick on a later tick
                        Return False
                    End If
-                   SelectRow(frm.dgvHTTZM, "CCD", ccd)
-                   Press(frm.dgvHTTZM, Keys.Return)
+                   SelectRow(frm.dgv顧客, "CCD", ccd)
+                   Press(frm.dgv顧客, Keys.Return)
                    Return True
                End Function
     End Function
@@ -47,10 +47,10 @@ Public Class LookupTests
                            f.Close()
                            Return True
                        End Function
-            Fkey(frm, 5)
+            Fkey(frm, F顧客情報)
             Assert.Empty(rows)                     ' no customer: nothing opens
             Enter(frm.txt顧客, "1001")
-            Fkey(frm, 5)
+            Fkey(frm, F顧客情報)
             Assert.Equal({2, 0, 2}, rows.ToArray)  ' slip 900 of 2026/12/01: two lines, bounds inclusive
         End Using
     End Sub
@@ -65,7 +65,7 @@ Public Class LookupTests
         End Using
         Using frm = StartForm("1")
             OnDialog = PickCustomer(1001)
-            Fkey(frm, 18)
+            Fkey(frm, F顧客検索)
             Assert.Equal(1001L, frm.Kyaku)
             Assert.Equal("株式会社みどり商店", frm.lbl顧客NM.Text)
         End Using
@@ -100,12 +100,12 @@ Public Class LookupTests
                            FindButton(f, "OK").PerformClick()
                            Return True
                        End Function
-            Fkey(frm, 13)
+            Fkey(frm, F担当)
             Assert.Equal({"パスワードが違います。担当者入力できません"}, Messages)
             Assert.Equal(2, intMasters)
             Assert.Equal("佐藤 一郎", frm.CntHP.mcntHP_NAME(9))
             strPass = "1234"
-            Fkey(frm, 13)
+            Fkey(frm, F担当)
             Assert.Equal("鈴木 花子", frm.CntHP.mcntHP_NAME(9))
             Assert.Single(Messages)
         End Using
@@ -144,7 +144,7 @@ Public Class LookupTests
                            f.Close()
                            Return True
                        End Function
-            Fkey(frm, 20)
+            Fkey(frm, F商品ﾏｽﾀ)
             Assert.Contains("店舗: 1", strInfo)
         End Using
     End Sub
@@ -154,7 +154,7 @@ Public Class LookupTests
         Using frm = StartForm()
             Enter(frm.txt顧客, "1001")
             Assert.Equal("株式会社みどり商店", frm.lbl顧客NM.Text)
-            Fkey(frm, 3)
+            Fkey(frm, F中止)
             Assert.Equal(0L, frm.Kyaku)
             Assert.Equal("", frm.lbl顧客NM.Text)
             Assert.Equal(0, frm.DetailInputView.RowCount)
