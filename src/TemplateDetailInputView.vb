@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.MultiRow
 
 ''' <summary>
-''' 明細入力のテンプレート。セルは入力順で、各セルは DetailInputViewModel の同名プロパティに結び付く。
+''' 明細入力のテンプレート。セルは入力順で、各セルは DetailInputViewModel の同名プロパティ（Tani は TaniName）に結び付く。
 ''' </summary>
 Public Class TemplateDetailInputView
     Inherits Template

@@ -168,7 +168,7 @@ Partial Public Class frmH0501QF
     ''' <summary>区分の入った明細行（画面の順）</summary>
     Public ReadOnly Property ValidData As List(Of DetailInputViewModel)
         Get
-            Return _InputData.Where(Function(x) x.Kubn <> 0).ToList
+            Return _InputData.Where(Function(x) x.Kubn <> MeisaiKubn.入力なし).ToList
         End Get
     End Property
 #End Region

@@ -108,14 +108,13 @@ Public Class frm売上履歴
     Private Sub subShow()
         Dim intFrom As Integer = CInt(dtpFrom.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture))
         Dim intTo As Integer = CInt(dtpTo.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture))
-        Dim lst = New HistoryDao(gobjCommDB).Find(_kyaku.Cd, intFrom, intTo).
+        dgvHistory.DataSource = New HistoryDao(gobjCommDB).Find(_kyaku.Cd, intFrom, intTo).
             Select(Function(x) New HistoryViewModel With {
                 .SDate = x.S_DATE,
                 .Jan = x.JAN,
                 .SyohnNm = x.SNM,
                 .Kosu = x.KOSU,
-                .Urkin = If(x.TAXKUBN = 1, x.URKINS, x.URKIN)}).ToList
-        dgvHistory.DataSource = lst
+                .Urkin = If(x.TAXKUBN = clsQFLA.TaxKubn.内税, x.URKINS, x.URKIN)}).ToList
     End Sub
 
 End Class

@@ -68,7 +68,7 @@ Module modMaster
         Return fncFindRow(dtb, code) IsNot Nothing
     End Function
 
-    ''' <summary>数字以外を除いて Integer に（"2026/12/15" → 20261215）。数字が無い・範囲外は 0</summary>
+    ''' <summary>数字以外（先頭のマイナスは残す）を除いて Integer に（"2026/12/15" → 20261215）。数字が無い・範囲外は 0</summary>
     Public Function fncCheck_CInt(ByVal strText As String) As Integer
         Dim lngValue As Long = fncCheck_CLng(strText)
         If lngValue < Integer.MinValue OrElse Integer.MaxValue < lngValue Then Return 0
