@@ -5,7 +5,7 @@ Public Class NewSlipTests
     ''' <summary>F6, header with customer and dates, Enter on 伝票番号 (0 = draw a number).</summary>
     Private Function OpenNewSlip(ByVal kyaku As String, Optional ByVal sDate As String = "2026/12/15", Optional ByVal denp As String = "0") As frmH0501QF
         Dim frm = StartForm()
-        Fkey(frm, 6)
+        Fkey(frm, F新規)
         Enter(frm.txt顧客, kyaku)
         Enter(frm.txtS_DATE, sDate)
         Enter(frm.txtDDate, sDate)
@@ -78,7 +78,7 @@ Public Class NewSlipTests
             Assert.Equal("9,570", frm.lblTotal.Text)
             Assert.Equal(5, frm.ValidData.Count)
 
-            Fkey(frm, 12)
+            Fkey(frm, F実行)
             Assert.Equal($"伝票番号 : {denp,6} を新規登録しました。", frm.CntFP.mcntFPstrMsg)
             Dim w = $" FROM URTZM WHERE DENP = {denp} AND DELDATE = 0"
             Assert.Equal("1,2,3,4,5", CStr(Scalar("SELECT GROUP_CONCAT(GYO ORDER BY GYO)" & w)))
@@ -110,7 +110,7 @@ Public Class NewSlipTests
             Assert.Equal(0, frm.DetailInputView.RowCount)
         End Using
         Using frm = StartForm()
-            Fkey(frm, 6)
+            Fkey(frm, F新規)
             Enter(frm.txtTanto, "")
             Enter(frm.txtDenp, "0")
             Assert.Contains(Messages, Function(m) m.EndsWith("の入力がありません"))

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports Xunit
 
-''' <summary>Jobs 4 and 5: taking over an order (受注) and filling quantities from a shipment (出荷).</summary>
+''' <summary>Taking over an order (受注) and filling quantities from a shipment (出荷).</summary>
 Public Class OrderShipmentTests
     Private Const SampleOrder As String = "WHERE KAISYA = 1 AND S_DATE = 20261210 AND TENPO = 1 AND SEQ = 501"
 
@@ -45,7 +45,7 @@ Public Class OrderShipmentTests
                            f.DialogResult = DialogResult.Cancel      ' print settings after the save
                            Return True
                        End Function
-            Fkey(frm, 12)
+            Fkey(frm, F実行)
             Assert.Equal("10,5,8,0", Dekosu())
             Enter(frm.txt受注SEQ, "501")
             Assert.Equal({0D, 0D, 12D, 0D}, Kosus(frm))
@@ -74,7 +74,7 @@ Public Class OrderShipmentTests
                            title = f.Text
                            Return PickFirst(f)
                        End Function
-            Fkey(frm, 11)
+            Fkey(frm, F検索)
             Assert.Equal("受注伝票検索", title)
             Assert.Equal(501, frm.ReceiveSeqNo)
             Assert.Equal(1001L, frm.Kyaku)
@@ -96,7 +96,7 @@ Public Class OrderShipmentTests
                            f.DialogResult = DialogResult.Cancel
                            Return True
                        End Function
-            Fkey(frm, 12)
+            Fkey(frm, F実行)
             Assert.Equal("10,5,0,0", Dekosu())
             Assert.Equal(22000D, CDec(Scalar("SELECT MAX(KEI) FROM URTZM WHERE HTTZ_SEQ = 801")))
             Assert.NotEqual(0L, CLng(Scalar("SELECT MIN(URDATE) FROM HTTZM WHERE DENP = 7001")))
@@ -111,7 +111,7 @@ Public Class OrderShipmentTests
                            f.Close()
                            Return True
                        End Function
-            Fkey(frm, 4)
+            Fkey(frm, F出荷検索)
             Assert.Equal(0, offered)
         End Using
     End Sub
@@ -121,7 +121,7 @@ Public Class OrderShipmentTests
         Using frm = StartForm()
             Enter(frm.txt受注SEQ, "501")
             OnDialog = AddressOf PickFirst
-            Fkey(frm, 4)
+            Fkey(frm, F出荷検索)
             Assert.Equal(7001, frm.ShipmentDenpNo)
             Assert.Equal({6D, 5D, 0D, 0D}, Kosus(frm))
         End Using

@@ -23,7 +23,7 @@ Public Class PrintTests
     End Function
 
     Private Shared Sub LoadForChange(ByVal frm As frmH0501QF)
-        Fkey(frm, 7)
+        Fkey(frm, F変更)
         Enter(frm.txtDenp, "900")
     End Sub
 
@@ -33,7 +33,7 @@ Public Class PrintTests
             OnDialog = Answer(501, True)
             LoadForChange(frm)
             EnterCell(frm.DetailInputView, 0, frm.Template1.Kosu.CellIndex, "3")
-            Fkey(frm, 12)
+            Fkey(frm, F実行)
             Pump(300)
             Assert.NotNull(mlstPages)
             Assert.Single(mlstPages)
@@ -57,7 +57,7 @@ Public Class PrintTests
                                                                            $"UPDATE J SET GYO = {g}; INSERT INTO JUTZT SELECT * FROM J;")))
             OnDialog = Answer(10, False)
             LoadForChange(frm)
-            Fkey(frm, 10)
+            Fkey(frm, F印刷)
             Pump(300)
             Assert.Equal(2, mlstPages.Count)
             Assert.Contains("納品書番号 : 10    頁 : 1", mlstPages(0))
@@ -74,7 +74,7 @@ Public Class PrintTests
                            FindButton(f, "キャンセル").PerformClick()
                            Return True
                        End Function
-            Fkey(frm, 10)
+            Fkey(frm, F印刷)
             Pump(300)
             Assert.Null(mlstPages)
         End Using
@@ -84,14 +84,14 @@ Public Class PrintTests
     Public Sub Mode_1_previews_the_unified_slip_and_an_empty_one_not()
         Using frm = StartForm("1")
             OnDialog = Answer(1, True)
-            Fkey(frm, 7)
+            Fkey(frm, F変更)
             ' Nothing loaded: the slip read back is empty and nothing is previewed.
-            Fkey(frm, 10)
+            Fkey(frm, F印刷)
             Pump(300)
             Assert.Null(mlstPages)
 
             Enter(frm.txtDenp, "900")
-            Fkey(frm, 12)
+            Fkey(frm, F実行)
             Pump(300)
             Assert.Single(mlstPages)
             Dim page = mlstPages(0)

@@ -11,7 +11,7 @@ Public Class StartTests
             Assert.Equal(CStr(Scalar("SELECT NM FROM TANTO WHERE KAISYA = 1 AND CD = 1")), frm.CntHP.mcntHP_NAME(9))
             Assert.Equal("本店", frm.lblTenpoNM.Text)
             Assert.False(frm.txtNibSeq1.Visible)
-            Assert.True(frm.CntFP.mcntFPintF_FUNC(6))
+            Assert.True(frm.CntFP.mcntFPintF_FUNC(F新規))
         End Using
     End Sub
 
@@ -21,7 +21,7 @@ Public Class StartTests
             Assert.True(gblnIs統一伝票)
             Assert.True(frm.txtNibSeq1.Visible)
             Assert.True(frm.txt分類CD.Visible)
-            Assert.True(frm.CntFP.mcntFPintF_FUNC(18))
+            Assert.True(frm.CntFP.mcntFPintF_FUNC(F顧客検索))
         End Using
     End Sub
 
@@ -29,7 +29,7 @@ Public Class StartTests
     Public Sub F1_ends_and_writes_the_settings_back()
         Dim frm = StartForm()
         gobjCommDB.Xml初期設定.Xml名称 = "書き戻し"
-        Fkey(frm, 1)
+        Fkey(frm, F終了)
         Assert.True(frm.IsDisposed)
         Assert.Contains("書き戻し", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "INI", "clsCommDB.xml")))
     End Sub

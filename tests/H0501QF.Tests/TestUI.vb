@@ -8,11 +8,12 @@ Imports Xunit
 ''' <summary>
 ''' Drives the real form on the test thread: the sample database is loaded afresh, the command line
 ''' points the program at the test folder, keys go through the controls' own key handlers, and every
-''' modal window (message boxes included) is handed to <see cref="OnDialog"/>.
+''' modal window is answered: message boxes are recorded in <see cref="Messages"/> and closed with OK,
+''' the others are handed to <see cref="OnDialog"/>.
 ''' </summary>
 Public Module TestUI
     Public Messages As New List(Of String)
-    ''' <summary>Called for each modal window that opens; returns True when it has answered it.</summary>
+    ''' <summary>Called on each tick for each open modal window other than a message box, until it returns True (answered).</summary>
     Public OnDialog As Func(Of Form, Boolean)
     Private WithEvents tmrWatch As Timer
     Private ReadOnly mobjSeen As New HashSet(Of Form)
@@ -82,10 +83,9 @@ Public Module TestUI
         Loop While Date.Now < t
     End Sub
 
-    ''' <summary>Sends a key through the control's own KeyDown (and KeyPress for characters).</summary>
+    ''' <summary>Sends a key through the control's own KeyDown.</summary>
     Public Sub Press(ByVal ctl As Control, ByVal key As Keys)
-        Dim e As New KeyEventArgs(key)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, {e})
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, {New KeyEventArgs(key)})
         Pump(100)
     End Sub
 
@@ -154,8 +154,7 @@ End Module
 ''' <summary>Grid helpers: keys the grid itself handles (Enter/Tab go through ProcessCmdKey), and typing into a cell.</summary>
 Public Module GridUI
     Public Sub GridKey(ByVal grid As GrapeCity.Win.MultiRow.GcMultiRow, ByVal key As Keys)
-        Dim m = GetType(GrapeCity.Win.MultiRow.GcMultiRow).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic)
-        m.Invoke(grid, New Object() {New Message, key})
+        GetType(GrapeCity.Win.MultiRow.GcMultiRow).GetMethod("ProcessCmdKey", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, New Object() {New Message, key})
         Pump(100)
     End Sub
 
